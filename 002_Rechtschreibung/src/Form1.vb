@@ -1,0 +1,529 @@
+Public Class Form1
+
+    Public Sub New()
+        MyBase.New()
+
+        'Dieser Aufruf ist für den Windows Form-Designer erforderlich.
+        InitializeComponent()
+
+    End Sub
+
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        app = "ABC Editor.Net"
+        exe = "Rechtschreibung.exe"
+        ver = "2.1"
+        Pfad = apath()
+        initsprache()
+        display()
+        ' The form is shown and painted before lesen, so the progress bar is visible while the
+        ' file loads.
+        Show()
+        Refresh()
+        lesen()
+        TextBox1.Text = ""
+        ToolBar1.ImageList = ImageList1
+        ToolBarButton1.ImageIndex = 1
+        tb1 = ToolBarButton1
+    End Sub
+    Sub display()
+        ProgressBar1.Width = Width - ProgressBar1.Left * 2
+        Button1.Left = Width - Button1.Width - 4
+        Button2.Left = Width - Button1.Width - 4
+        ' The text box fills the space left of the clear button and the right-aligned Add and
+        ' Change buttons.
+        TextBox1.Width = Width - TextBox1.Left * 2 - Button1.Width - 4 - Button4.Width - 4
+        Button4.Left = TextBox1.Left + TextBox1.Width + 2
+        Button4.Height = TextBox1.Height
+        Button4.Top = TextBox1.Top
+        ListView1.Width = Width - ListView1.Left * 2
+        ListView1.Height = Height - ListView1.Top - 4
+        ListView1.Columns(0).Width = ListView1.Width - 24
+    End Sub
+
+    Sub initsprache()
+        readSprache()
+        ' Sprache 0 keeps the German texts set in the designer. Any other value switches to
+        ' English.
+        If Sprache = 0 Then
+
+        Else
+            'Menüpunkte wurden in den Designer geschrieben...
+            Label1.Text = "Word Completion"
+
+            ListView1.Columns(0).Text = "Words"
+            Button1.Text = "Add"
+            Button2.Text = "Change"
+            MenuItem1.Text = "File"
+            MenuItem4.Text = "Delete"
+            MenuItem6.Text = "Import"
+            MenuItem12.Text = "Create Backup"
+            MenuItem13.Text = "Keyboard settings"
+            MenuItem2.Text = "Exit"
+            MenuItem9.Text = "Help"
+            MenuItem10.Text = "Hints"
+            MenuItem14.Text = "Delete all"
+            MenuItem17.Text = "Exit Windows"
+
+        End If
+    End Sub
+    Sub lesen()
+        On Error Resume Next
+        mouse(11)
+        Dim Pfad2 As Object
+        Pfad2 = "windows\dyncompdict.dat"
+        ' With On Error Resume Next, an unreadable file leaves inhalt empty, the loop does not
+        ' run, and the list stays empty.
+        Dim FN As System.IO.StreamReader = New System.IO.StreamReader(CStr(Pfad2), System.Text.Encoding.Default)
+        Dim inhalt As String
+        inhalt = FN.ReadToEnd
+        FN.Close()
+        Power = True
+        Dim Subitems As Object
+        Dim D As Object
+        Dim achse As Object
+        Dim pose As Object
+        Dim pos2 As Object
+        Dim i As Object
+        Dim X As String
+        Dim item As System.Windows.Forms.ListViewItem
+        ListView1.Items.Clear()
+        ListView1.Visible = 0
+        pos2 = 0
+
+
+        For i = 1 To Len(inhalt) - 1
+            nn = nn + 1
+            ' Each entry in the dictionary file starts with Chr(3) and ends with Chr(0). Setting i
+            ' to the end marker lets the next search start after the current word.
+            pos2 = InStr(i, inhalt, Chr(3))
+            pose = InStr(pos2 + 1, inhalt, Chr(0)) 'Finden von pos_komponente
+            If pose > 0 Then
+                X = Mid(inhalt, pos2 + 1, pose - pos2)
+                i = pose
+            End If
+
+
+            item = New System.Windows.Forms.ListViewItem()
+            ListView1.Items.Add(item)
+
+            item.ImageIndex = 0
+            item.Text = X
+
+
+            Subitems = CInt(i * 100 / Len(inhalt))
+
+            ' CInt already makes Subitems whole, so D is 0 and the bar is updated on every pass.
+            D = Subitems Mod 1
+
+            If D = 0 Then
+                ProgressBar1.Value = Subitems
+            End If
+
+            If Subitems >= 99 Then Exit For
+            If achse < Subitems Then achse = Subitems
+            ' The percentage can only fall when i jumps back. This happens when no further Chr(3)
+            ' is found, because the search then restarts from the start of the text.
+            If Subitems < achse Then Exit For
+
+        Next i
+
+        ListView1.Visible = 1
+        mouse(0)
+
+    End Sub
+    Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
+        On Error Resume Next
+        If Power = False Then Exit Sub
+        Dim i As Object
+        ' When nothing is selected, Item(0) raises an error, which is skipped, and the text box is
+        ' left unchanged.
+        i = ListView1.SelectedIndices.Item(0)
+        TextBox1.Text = ListView1.Items.Item(i).Text
+    End Sub
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim item As System.Windows.Forms.ListViewItem
+        item = New System.Windows.Forms.ListViewItem()
+        If TextBox1.Text = "" Then Exit Sub
+        ToolBarButton1.Enabled = True
+        ListView1.Items.Add(item)
+        item.ImageIndex = 0
+        item.Text = TextBox1.Text
+        TextBox1.Text = ""
+        InputPanel1.Enabled = False
+    End Sub
+    Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        Close()
+    End Sub
+    Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
+        speichern()
+    End Sub
+    Sub speichern()
+        On Error Resume Next
+        Refresh()
+        ' Power is False while saving, so the selection handler does not overwrite TextBox1. It is
+        ' set back to True at the end.
+        Power = False
+        Err.Clear()
+        Dim Pfad2 As Object
+        Pfad2 = "\windows\dyncompdict.dat"
+        mouse(11)
+        ' This gives Count + 1 elements, indices 0 to Count.
+        Dim worte(ListView1.Items.Count) As String
+        Dim i, j As Object
+        Dim Subitems As Object
+        Dim Text As Object
+        Dim D As Object
+        Dim D2 As Object
+        For i = 0 To ListView1.Items.Count - 1
+            'i: Wortzähler
+            Text = ListView1.Items.Item(i).Text
+
+
+            ' On OS version 2006 and later, each word is also sent as keystrokes into TextBox1
+            ' before the file is written.
+            If VersionOS() >= 2006 Then
+                Refresh()
+                TextBox1.Text = ""
+                SendKeysEx(CType(Text, String), TextBox1)
+
+            End If
+
+            Dim Hex As Object
+            Hex = ""
+            'umwandeln in Hex:
+            For D = 1 To Len(Text) 'Buchstabenzähler
+
+                ' Each character becomes its lowercase code as two hex digits, so "Ab" turns into
+                ' "6162" and the full entry into "03616200". Sorting the hex strings therefore
+                ' orders words by lowercase character code.
+                D2 = Microsoft.VisualBasic.Hex(Asc(LCase(Mid(Text, D, 1))))
+
+                ' Padding to two digits keeps every character the same width, so hex strings
+                ' compare character by character when sorted.
+                If Len(D2) = 1 Then D2 = "0" & D2
+                Hex = Hex & D2
+            Next D
+
+            ' The "03" and "00" make every entry Chr(3) & word & Chr(0), the same framing that
+            ' lesen searches for.
+            worte(i + 1) = "03" & Hex & "00" 'hier sind die reinen worte
+            ' The bar covers 0 to 50 while encoding and 50 to 100 while decoding. For example,
+            ' with 10 words and i = 4 it shows 20 and then 70.
+            Subitems = CInt((i * 50) / ListView1.Items.Count)
+            D = Subitems Mod 1
+            If D = 0 Then
+                ProgressBar1.Value = Subitems
+            End If
+        Next i
+
+        ' Slot 0 of worte is never filled and stays Nothing; Array.Sort puts Nothing first, so
+        ' after sorting the words still sit at indices 1 to Count, which is what the write loop
+        ' reads.
+        Array.Sort(worte)
+
+
+        Dim Hex2 As Object
+        Hex2 = ""
+
+
+        ' False truncates the file, so the saved list always replaces the old dictionary
+        ' completely.
+        Dim FN As System.IO.StreamWriter = New System.IO.StreamWriter(CStr(Pfad2), False, System.Text.Encoding.Default)
+
+        For i = 0 To ListView1.Items.Count - 1
+            j = ""
+            j = worte(i + 1)
+
+            For D = 1 To Len(j) Step 2 'Buchstabenzähler
+
+                ' Each hex pair is turned back into one character, e.g. "&H61" gives 97, which is
+                ' "a".
+                Hex2 = Hex2 & Chr(Int("&H" & Mid(j, D, 2)))
+
+            Next D
+
+            Subitems = CInt(50 + (i * 50 / ListView1.Items.Count))
+            D = Subitems Mod 1
+            If D = 0 Then
+                ProgressBar1.Value = Subitems
+            End If
+        Next i
+
+
+        FN.Write(Hex2)
+        FN.Flush()
+        FN.Close()
+
+        ProgressBar1.Value = 100
+        Refresh()
+        TextBox1.Refresh()
+        TextBox1.Text = ""
+        ToolBarButton1.Enabled = False
+        InputPanel1.Enabled = False
+        mouse(0)
+        Power = True
+    End Sub
+
+    Private Sub MenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+        On Error Resume Next
+        Dim i As Object
+        i = ListView1.SelectedIndices.Item(0)
+        ListView1.Items.RemoveAt(i)
+        ToolBarButton1.Enabled = True
+    End Sub
+    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        Dim msgb As Object
+
+        ' ToolBarButton1.Enabled serves as the unsaved-changes flag. Edits set it and speichern
+        ' clears it. 36 is Yes/No with a question icon, and 7 is the No answer.
+        If ToolBarButton1.Enabled = True And VersionOS() < 2006 Then
+            If Sprache = 0 Then
+                msgb = MsgBox("Wollen Sie die Änderungen speichern?", 36, "Speichern...")
+            End If
+            If Sprache = 1 Then
+                msgb = MsgBox("Would you like save the changes?", 36, "Save...")
+            End If
+            ' Answering No here leaves the whole handler, so the soft reset question is skipped as
+            ' well.
+            If msgb = 7 Then Exit Sub
+            speichern()
+        End If
+
+        If VersionOS() < 2006 Then
+            If Sprache = 0 Then
+                msgb = MsgBox("Die Änderungen werden nach einem Softreset wirksam. Wollen Sie jetzt einen Softreset durchführen?", 36, "Softreset...")
+            End If
+            If Sprache = 1 Then
+                msgb = MsgBox("The changes are active after softreset. Would you like perform a softreset now?", 36, "Softreset...")
+            End If
+            If msgb = 7 Then Exit Sub
+            SoftReset()
+        End If
+    End Sub
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+        On Error Resume Next
+        If TextBox1.Text = "" Then Exit Sub
+        ToolBarButton1.Enabled = True
+        Dim i As Object
+        i = ListView1.SelectedIndices.Item(0)
+        ListView1.Items.Item(i).Text = TextBox1.Text
+        TextBox1.Text = ""
+        InputPanel1.Enabled = False
+    End Sub
+
+    Private Sub MenuItem5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
+        Dim msgb As Object
+        If Sprache = 0 Then
+            msgb = MsgBox("Wollen Sie jetzt einen Softrese durchführen?", 36, "Softreset...")
+        End If
+        If Sprache = 1 Then
+            msgb = MsgBox("Would you like perform a softreset now?", 36, "Softreset...")
+        End If
+        If msgb = 7 Then Exit Sub
+
+        If ToolBarButton1.Enabled = True Then
+            If Sprache = 0 Then
+                msgb = MsgBox("Wollen Sie die Änderungen speichern?", 36, "Speichern...")
+            End If
+            If Sprache = 1 Then
+                msgb = MsgBox("Would you like save changes?", 36, "Save...")
+            End If
+            ' The soft reset below runs whether or not the user chose to save.
+            If msgb <> 7 Then speichern()
+        End If
+
+        SoftReset()
+    End Sub
+    Private Sub MenuItem12_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
+        backup()
+    End Sub
+
+    ''' <summary>
+    ''' The backup holds one word per line with CR LF, the format that the import reads back.
+    ''' </summary>
+    Sub backup()
+        Dim i, Subitems, D As Object
+        Dim Pfad2 As Object
+        Pfad2 = "\My Documents\backup.dic"
+        mouse(11)
+        Dim FN As System.IO.StreamWriter = New System.IO.StreamWriter(CStr(Pfad2), False, System.Text.Encoding.Default)
+
+        Dim word, page As Object
+        For i = 0 To ListView1.Items.Count - 1
+            word = ListView1.Items.Item(i).Text
+            page = page & word & Chr(13) & Chr(10)
+            Subitems = CInt((i * 100) / ListView1.Items.Count)
+            D = Subitems Mod 1
+            If D = 0 Then
+                ProgressBar1.Value = Subitems
+            End If
+        Next i
+        FN.Write(page)
+        FN.Flush()
+        FN.Close()
+
+        ProgressBar1.Value = 100
+        InputPanel1.Enabled = False
+        mouse(0)
+    End Sub
+
+    Private Sub MenuItem13_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
+        Dim Form2 As New Form2()
+        Form2.Show()
+    End Sub
+
+    Private Sub MenuItem10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
+        Dim titel, inhalt, Dat As Object
+
+        If Sprache = 0 Then
+            Dat = Pfad & "hilfe.txt"
+            titel = "Hilfe..."
+        End If
+
+        If Sprache = 1 Then
+            Dat = Pfad & "help.txt"
+            titel = "Help..."
+        End If
+
+        Dim sr As System.IO.StreamReader = System.IO.File.OpenText(Dat)
+
+
+        inhalt = sr.ReadToEnd()
+        sr.Close()
+
+        MsgBoxB(inhalt, 32, titel)
+
+    End Sub
+    Private Sub MenuItem11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
+        Programminfo2()
+    End Sub
+    Private Sub MenuItem14_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem14.Click
+        Dim msgb As Object = 7
+        If Sprache = 0 Then 'deutsch
+            msgb = MsgBox("Wollen Sie wirklich die gesamte Liste löschen?", 36, "Löschen...")
+        Else 'english
+            msgb = MsgBox("Would you like delete the complete list?", 36, "Delete all..")
+        End If
+        If msgb = 7 Then Exit Sub
+
+        ' The backup is written before clearing, so the full list survives in backup.dic even
+        ' though speichern then writes an empty dictionary.
+        backup()
+        ListView1.Items.Clear()
+        speichern()
+    End Sub
+
+    Private Sub MenuItem6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+        On Error Resume Next
+        OpenFileDialog1.Filter = "*.dic|*.dic"
+        OpenFileDialog1.ShowDialog()
+        Dim datei As Object
+        datei = LCase(OpenFileDialog1.FileName)
+
+        If datei = "" Then
+            Exit Sub
+        End If
+
+        ' Imports are limited to 8000 bytes.
+        If fileLen(CStr(datei)) > 8000 Then
+            If Sprache = 0 Then
+                MsgBox("Datei zu groß, bitte max 8 KB benutzen.", 64)
+            End If
+            If Sprache = 1 Then
+                MsgBox("File to big, please use max. 8 KB.", 64)
+            End If
+            Exit Sub
+        End If
+
+
+        ' Importing a file named like the backup replaces the list. Any other file is appended to
+        ' it.
+        If InStr(1, datei, "backup.dic") > 0 Then ListView1.Items.Clear()
+        mouse(11)
+
+        Dim FN As System.IO.StreamReader = New System.IO.StreamReader(CStr(datei), System.Text.Encoding.Default)
+        Dim inhalt As Object
+        Dim item As System.Windows.Forms.ListViewItem
+
+        Do
+
+            inhalt = FN.ReadLine
+
+            If inhalt <> "" Then
+                item = New System.Windows.Forms.ListViewItem
+                ListView1.Items.Add(item)
+
+                item.ImageIndex = 0
+                item.Text = inhalt
+            End If
+        Loop Until inhalt = ""
+
+        FN.Close()
+        ToolBarButton1.Enabled = True
+        InputPanel1.Enabled = False
+        mouse(0)
+        Power = True
+    End Sub
+
+    Private Sub MenuItem15_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
+        mailTorvirel()
+    End Sub
+
+    Private Sub MenuItem16_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem16.Click
+        wwwTorvirel()
+    End Sub
+
+    Private Sub MenuItem17_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem17.Click
+        BeendenXP()
+    End Sub
+
+    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+        display()
+    End Sub
+
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
+
+    End Sub
+
+    Private Sub TextBox1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub MenuItem18_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        SendKeysEx("Hallodrian", TextBox1)
+
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        TextBox1.Text = ""
+    End Sub
+
+    Private Sub TextBox1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.LostFocus
+        InputPanel1.Enabled = False
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        TextBox1.Text = ""
+    End Sub
+
+    Private Sub MenuItem18_Click_1(ByVal sender As Object, ByVal e As System.EventArgs)
+        MsgBox(Asc(UCase("ä")))
+    End Sub
+
+    Private Sub TextBox1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyUp
+
+    End Sub
+
+    Private Sub Button3_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Button3.KeyDown
+
+    End Sub
+
+    Private Sub Form1_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+
+    End Sub
+
+    Private Sub Form1_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+
+    End Sub
+End Class
