@@ -70,7 +70,7 @@ Public Class Form1
         On Error Resume Next
         mouse(11)
         Dim Pfad2 As Object
-        Pfad2 = "windows\dyncompdict.dat"
+        Pfad2 = "\windows\dyncompdict.dat"
         ' With On Error Resume Next, an unreadable file leaves inhalt empty, the loop does not
         ' run, and the list stays empty.
         Dim FN As System.IO.StreamReader = New System.IO.StreamReader(CStr(Pfad2), System.Text.Encoding.Default)
@@ -98,7 +98,7 @@ Public Class Form1
             pos2 = InStr(i, inhalt, Chr(3))
             pose = InStr(pos2 + 1, inhalt, Chr(0)) 'Finden von pos_komponente
             If pose > 0 Then
-                X = Mid(inhalt, pos2 + 1, pose - pos2)
+                X = Mid(inhalt, pos2 + 1, pose - pos2 - 1)
                 i = pose
             End If
 
@@ -119,7 +119,8 @@ Public Class Form1
                 ProgressBar1.Value = Subitems
             End If
 
-            If Subitems >= 99 Then Exit For
+            ' The loop ends after the last word, when no further Chr(3) follows.
+            If InStr(i, inhalt, Chr(3)) = 0 Then Exit For
             If achse < Subitems Then achse = Subitems
             ' The percentage can only fall when i jumps back. This happens when no further Chr(3)
             ' is found, because the search then restarts from the start of the text.
@@ -418,7 +419,7 @@ Public Class Form1
         OpenFileDialog1.Filter = "*.dic|*.dic"
         OpenFileDialog1.ShowDialog()
         Dim datei As Object
-        datei = LCase(OpenFileDialog1.FileName)
+        datei = OpenFileDialog1.FileName
 
         If datei = "" Then
             Exit Sub
@@ -438,7 +439,9 @@ Public Class Form1
 
         ' Importing a file named like the backup replaces the list. Any other file is appended to
         ' it.
-        If InStr(1, datei, "backup.dic") > 0 Then ListView1.Items.Clear()
+        ' Only the comparison is in lower case: the file is opened by its name as it is, since a file
+        ' system may tell cases apart.
+        If InStr(1, LCase(datei), "backup.dic") > 0 Then ListView1.Items.Clear()
         mouse(11)
 
         Dim FN As System.IO.StreamReader = New System.IO.StreamReader(CStr(datei), System.Text.Encoding.Default)
