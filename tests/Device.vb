@@ -39,12 +39,12 @@ Module Device
         Dim watch = Diagnostics.Stopwatch.StartNew()
         AddHandler timer.Tick,
             Sub()
-                If asked.Count = answers.Length Then timer.Stop() : Exit Sub
                 ' A dialog that the answers do not fit is closed after 10 s, so the test fails and goes on.
                 If watch.ElapsedMilliseconds > 10000 Then
                     timer.Stop()
                     Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
                 End If
+                If asked.Count = answers.Length Then Exit Sub
                 For Each dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
                     Dim controls = All(dialog)
                     Dim reply = answers(asked.Count)
