@@ -147,8 +147,10 @@ Public Class Jobs
     End Sub
 
     <Fact>
-    Sub Delete_RemovesTheSelectedWord()
+    Sub Delete_RemovesTheSelectedWord_AndNoneWithoutASelection()
         Dim form = Start("apfel", "birne", "kiwi")
+        form.MenuItem4.PerformClick()
+        Assert.Equal({"apfel", "birne", "kiwi"}, Words(form))
         form.ListView1.Items(1).Selected = True
         form.MenuItem4.PerformClick()
         Assert.Equal({"apfel", "kiwi"}, Words(form))
@@ -226,7 +228,7 @@ Public Class Jobs
     End Function
 
     <Fact>
-    Sub KeyboardSettings_ShowsAndStoresTheNumberOfSuggestedWords()
+    Sub KeyboardSettings_ShowsAndStoresTheNumberOfSuggestedWords_AndNothingForAnEmptyBox()
         Dim before = Sip().GetValue("SuggWords")
         Sip().DeleteValue("SuggWords", False)
         Try
@@ -234,6 +236,10 @@ Public Class Jobs
             Dim settings = KeyboardSettings(form)
             Assert.Equal(Enumerable.Range(1, 12).Cast(Of Object), settings.ComboBox1.Items.Cast(Of Object))
             Assert.Equal("", settings.ComboBox1.Text)
+            settings.Button1.PerformClick()
+            Assert.True(settings.IsDisposed)
+            Assert.Null(Sip().GetValue("SuggWords"))
+            settings = KeyboardSettings(form)
             settings.ComboBox1.SelectedIndex = 6
             settings.Button1.PerformClick()
             Assert.Equal(Of Object)(7, Sip().GetValue("SuggWords"))

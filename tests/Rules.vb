@@ -20,11 +20,11 @@ Public Class Rules
     End Sub
 
     <Fact>
-    Sub SendKeysEx_TypesBracedKeysModifiersAndCapitals()
+    Sub SendKeysEx_TypesBracedKeysModifiersCapitalsAndPunctuation()
         Dim form As New Form1
         form.Show()
         PointAt(form.TextBox1)
-        For Each pair In {({"ab{BS}c", "ac "}), ({"+x{F2}Y", "xY "})}
+        For Each pair In {({"ab{BS}c", "ac "}), ({"+x{F2}Y", "xY "}), ({"Ä-b,c.", "Ä-b,c. "})}
             keyboard.SendKeysEx(pair(0), form.TextBox1)
             Pump(Function() form.TextBox1.Text = pair(1))
             Assert.Equal(pair(1), form.TextBox1.Text)

@@ -259,7 +259,9 @@ Public Class Form1
         Refresh()
         TextBox1.Refresh()
         TextBox1.Text = ""
-        ToolBarButton1.Enabled = False
+        ' An error on the way, such as a file that could not be written, leaves the list marked
+        ' unsaved.
+        ToolBarButton1.Enabled = (Err.Number <> 0)
         InputPanel1.Enabled = False
         mouse(0)
         Power = True
@@ -267,7 +269,8 @@ Public Class Form1
 
     Private Sub MenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
         On Error Resume Next
-        Dim i As Object
+        ' -1 stands for no selection, so that RemoveAt then fails too and no word is removed.
+        Dim i As Object = -1
         i = ListView1.SelectedIndices.Item(0)
         ListView1.Items.RemoveAt(i)
         ToolBarButton1.Enabled = True

@@ -35,6 +35,9 @@ Partial Class Form2
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' Errors are skipped, so text that is no number, such as an empty box, stores nothing and
+        ' the dialog still closes.
+        On Error Resume Next
         Dim AppKey As InTheHand.Win32.RegistryKey
         AppKey = InTheHand.Win32.Registry.CurrentUser.OpenSubKey("ControlPanel\Sip", True)
         ' Stored as a DWord, so the combo box text has to be a number.

@@ -227,6 +227,9 @@ Module keyboard
                 ElseIf UCase(Mid(sText, intLoop + 1, 5)) = "PRINT" Then
                     enumVirtKey = eVirtualKeyCode.VK_SNAPSHOT
                     intLoop = intLoop + 6
+                Else
+                    ' A brace with no known name sends no key; what follows is typed as it stands.
+                    Continue For
                 End If
             ElseIf strChar = "+" Then
                 enumVirtKey = eVirtualKeyCode.VK_SHIFT
@@ -246,23 +249,23 @@ Module keyboard
                 enumVirtKey = &HDB
             Else
                 'Get here for normal alpha and numeric characters etc.
+                ' VkKeyScan gives the key in the low byte and Shift (&H100) in the high byte, e.g.
+                ' "A" gives &H141 and "." &HBE.
+                intKey = VkKeyScan(Asc(strChar))
                 'Detect whether to send virtual shift
-                bCapsLock = ((UCase(strChar) = strChar) And Not IsNumeric(strChar))
+                bCapsLock = (intKey And &H100) <> 0
                 'send virtual shift
                 If bCapsLock Then
                     'send a virtual shift (&H10)
                     keybd_event(eVirtualKeyCode.VK_SHIFT, 0, 0, 0)
                 End If
                 'And assign the virtual key code constant
-                enumVirtKey = Asc(UCase(strChar))
+                enumVirtKey = intKey And 255
             End If
             'sendkeys - "calculate" VbKey
             tBox.Focus()
             ' Focus is set again before every key because keybd_event goes to whichever window has
-            ' focus. Plain characters use Asc of the upper-case character as the virtual key,
-            ' which matches for A–Z and 0–9, e.g. "a" gives 65. Any character UCase leaves
-            ' unchanged, except digits, had Shift pressed above, so punctuation and space are
-            ' typed shifted too.
+            ' focus.
             keybd_event(enumVirtKey, 0, 0, 0)
             keybd_event(enumVirtKey, 0, KEYEVENTF_KEYUP, 0)
 

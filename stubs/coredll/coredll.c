@@ -83,7 +83,7 @@ static const struct { int vk; KeySym sym; } keys[] = {
     {0x26, XK_Up}, {0x27, XK_Right}, {0x28, XK_Down}, {0x29, XK_Select}, {0x2C, XK_Print},
     {0x2D, XK_Insert}, {0x2E, XK_Delete}, {0x2F, XK_Help}, {0x5B, XK_Super_L}, {0x5D, XK_Menu},
     {0x90, XK_Num_Lock}, {0x91, XK_Scroll_Lock}, {0xDE, XK_adiaeresis}, {0xC0, XK_odiaeresis},
-    {0xBA, XK_udiaeresis}, {0xDB, XK_ssharp},
+    {0xBA, XK_udiaeresis}, {0xDB, XK_ssharp}, {0xBC, XK_comma}, {0xBD, XK_minus}, {0xBE, XK_period},
 };
 
 static KeySym keysym(int vk)
@@ -124,6 +124,9 @@ int VkKeyScanA(uint8_t c)
     if ((c >= '0' && c <= '9') || c == ' ')
         return c;
     switch (c) {
+    case ',': return 0xBC;
+    case '-': return 0xBD;
+    case '.': return 0xBE;
     case 0xE4: return 0xDE;
     case 0xF6: return 0xC0;
     case 0xFC: return 0xBA;
