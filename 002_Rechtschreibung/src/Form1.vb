@@ -78,28 +78,28 @@ Public Class Form1
         inhalt = FN.ReadToEnd
         FN.Close()
         Power = True
-        Dim Subitems As Object
+        Dim Prozent As Object
         Dim D As Object
-        Dim achse As Object
-        Dim pose As Object
-        Dim pos2 As Object
+        Dim maxProzent As Object
+        Dim posEnde As Object
+        Dim posAnfang As Object
         Dim i As Object
-        Dim X As String
+        Dim Wort As String
         Dim item As System.Windows.Forms.ListViewItem
         ListView1.Items.Clear()
         ListView1.Visible = 0
-        pos2 = 0
+        posAnfang = 0
 
 
         For i = 1 To Len(inhalt) - 1
             nn = nn + 1
             ' Each entry in the dictionary file starts with Chr(3) and ends with Chr(0). Setting i
             ' to the end marker lets the next search start after the current word.
-            pos2 = InStr(i, inhalt, Chr(3))
-            pose = InStr(pos2 + 1, inhalt, Chr(0)) 'Finden von pos_komponente
-            If pose > 0 Then
-                X = Mid(inhalt, pos2 + 1, pose - pos2 - 1)
-                i = pose
+            posAnfang = InStr(i, inhalt, Chr(3))
+            posEnde = InStr(posAnfang + 1, inhalt, Chr(0)) 'Finden des Wortendes
+            If posEnde > 0 Then
+                Wort = Mid(inhalt, posAnfang + 1, posEnde - posAnfang - 1)
+                i = posEnde
             End If
 
 
@@ -107,24 +107,24 @@ Public Class Form1
             ListView1.Items.Add(item)
 
             item.ImageIndex = 0
-            item.Text = X
+            item.Text = Wort
 
 
-            Subitems = CInt(i * 100 / Len(inhalt))
+            Prozent = CInt(i * 100 / Len(inhalt))
 
-            ' CInt already makes Subitems whole, so D is 0 and the bar is updated on every pass.
-            D = Subitems Mod 1
+            ' CInt already makes Prozent whole, so D is 0 and the bar is updated on every pass.
+            D = Prozent Mod 1
 
             If D = 0 Then
-                ProgressBar1.Value = Subitems
+                ProgressBar1.Value = Prozent
             End If
 
             ' The loop ends after the last word, when no further Chr(3) follows.
             If InStr(i, inhalt, Chr(3)) = 0 Then Exit For
-            If achse < Subitems Then achse = Subitems
+            If maxProzent < Prozent Then maxProzent = Prozent
             ' The percentage can only fall when i jumps back. This happens when no further Chr(3)
             ' is found, because the search then restarts from the start of the text.
-            If Subitems < achse Then Exit For
+            If Prozent < maxProzent Then Exit For
 
         Next i
 
@@ -170,14 +170,14 @@ Public Class Form1
         mouse(11)
         ' This gives Count + 1 elements, indices 0 to Count.
         Dim worte(ListView1.Items.Count) As String
-        Dim i, j As Object
-        Dim Subitems As Object
-        Dim Text As Object
+        Dim i, eintrag As Object
+        Dim Prozent As Object
+        Dim Wort As Object
         Dim D As Object
         Dim D2 As Object
         For i = 0 To ListView1.Items.Count - 1
             'i: Wortzähler
-            Text = ListView1.Items.Item(i).Text
+            Wort = ListView1.Items.Item(i).Text
 
 
             ' On OS version 2006 and later, each word is also sent as keystrokes into TextBox1
@@ -185,19 +185,19 @@ Public Class Form1
             If VersionOS() >= 2006 Then
                 Refresh()
                 TextBox1.Text = ""
-                SendKeysEx(CType(Text, String), TextBox1)
+                SendKeysEx(CType(Wort, String), TextBox1)
 
             End If
 
             Dim Hex As Object
             Hex = ""
             'umwandeln in Hex:
-            For D = 1 To Len(Text) 'Buchstabenzähler
+            For D = 1 To Len(Wort) 'Buchstabenzähler
 
                 ' Each character becomes its lowercase code as two hex digits, so "Ab" turns into
                 ' "6162" and the full entry into "03616200". Sorting the hex strings therefore
                 ' orders words by lowercase character code.
-                D2 = Microsoft.VisualBasic.Hex(Asc(LCase(Mid(Text, D, 1))))
+                D2 = Microsoft.VisualBasic.Hex(Asc(LCase(Mid(Wort, D, 1))))
 
                 ' Padding to two digits keeps every character the same width, so hex strings
                 ' compare character by character when sorted.
@@ -210,10 +210,10 @@ Public Class Form1
             worte(i + 1) = "03" & Hex & "00" 'hier sind die reinen worte
             ' The bar covers 0 to 50 while encoding and 50 to 100 while decoding. For example,
             ' with 10 words and i = 4 it shows 20 and then 70.
-            Subitems = CInt((i * 50) / ListView1.Items.Count)
-            D = Subitems Mod 1
+            Prozent = CInt((i * 50) / ListView1.Items.Count)
+            D = Prozent Mod 1
             If D = 0 Then
-                ProgressBar1.Value = Subitems
+                ProgressBar1.Value = Prozent
             End If
         Next i
 
@@ -223,8 +223,8 @@ Public Class Form1
         Array.Sort(worte)
 
 
-        Dim Hex2 As Object
-        Hex2 = ""
+        Dim inhalt As Object
+        inhalt = ""
 
 
         ' False truncates the file, so the saved list always replaces the old dictionary
@@ -232,26 +232,26 @@ Public Class Form1
         Dim FN As System.IO.StreamWriter = New System.IO.StreamWriter(CStr(Pfad2), False, System.Text.Encoding.Default)
 
         For i = 0 To ListView1.Items.Count - 1
-            j = ""
-            j = worte(i + 1)
+            eintrag = ""
+            eintrag = worte(i + 1)
 
-            For D = 1 To Len(j) Step 2 'Buchstabenzähler
+            For D = 1 To Len(eintrag) Step 2 'Buchstabenzähler
 
                 ' Each hex pair is turned back into one character, e.g. "&H61" gives 97, which is
                 ' "a".
-                Hex2 = Hex2 & Chr(Int("&H" & Mid(j, D, 2)))
+                inhalt = inhalt & Chr(Int("&H" & Mid(eintrag, D, 2)))
 
             Next D
 
-            Subitems = CInt(50 + (i * 50 / ListView1.Items.Count))
-            D = Subitems Mod 1
+            Prozent = CInt(50 + (i * 50 / ListView1.Items.Count))
+            D = Prozent Mod 1
             If D = 0 Then
-                ProgressBar1.Value = Subitems
+                ProgressBar1.Value = Prozent
             End If
         Next i
 
 
-        FN.Write(Hex2)
+        FN.Write(inhalt)
         FN.Flush()
         FN.Close()
 
@@ -346,7 +346,7 @@ Public Class Form1
     ''' The backup holds one word per line with CR LF, the format that the import reads back.
     ''' </summary>
     Sub backup()
-        Dim i, Subitems, D As Object
+        Dim i, Prozent, D As Object
         Dim Pfad2 As Object
         Pfad2 = "\My Documents\backup.dic"
         mouse(11)
@@ -356,10 +356,10 @@ Public Class Form1
         For i = 0 To ListView1.Items.Count - 1
             word = ListView1.Items.Item(i).Text
             page = page & word & Chr(13) & Chr(10)
-            Subitems = CInt((i * 100) / ListView1.Items.Count)
-            D = Subitems Mod 1
+            Prozent = CInt((i * 100) / ListView1.Items.Count)
+            D = Prozent Mod 1
             If D = 0 Then
-                ProgressBar1.Value = Subitems
+                ProgressBar1.Value = Prozent
             End If
         Next i
         FN.Write(page)
