@@ -79,7 +79,6 @@ Public Class Form1
         FN.Close()
         Power = True
         Dim Prozent As Object
-        Dim D As Object
         Dim maxProzent As Object
         Dim posEnde As Object
         Dim posAnfang As Object
@@ -111,13 +110,7 @@ Public Class Form1
 
 
             Prozent = CInt(i * 100 / Len(inhalt))
-
-            ' CInt already makes Prozent whole, so D is 0 and the bar is updated on every pass.
-            D = Prozent Mod 1
-
-            If D = 0 Then
-                ProgressBar1.Value = Prozent
-            End If
+            ProgressBar1.Value = Prozent
 
             ' The loop ends after the last word, when no further Chr(3) follows.
             If InStr(i, inhalt, Chr(3)) = 0 Then Exit For
@@ -185,7 +178,7 @@ Public Class Form1
             If VersionOS() >= 2006 Then
                 Refresh()
                 TextBox1.Text = ""
-                SendKeysEx(CType(Wort, String), TextBox1)
+                SendKeysEx(Wort, TextBox1)
 
             End If
 
@@ -211,10 +204,7 @@ Public Class Form1
             ' The bar covers 0 to 50 while encoding and 50 to 100 while decoding. For example,
             ' with 10 words and i = 4 it shows 20 and then 70.
             Prozent = CInt((i * 50) / ListView1.Items.Count)
-            D = Prozent Mod 1
-            If D = 0 Then
-                ProgressBar1.Value = Prozent
-            End If
+            ProgressBar1.Value = Prozent
         Next i
 
         ' Slot 0 of worte is never filled and stays Nothing; Array.Sort puts Nothing first, so
@@ -232,7 +222,6 @@ Public Class Form1
         Dim FN As System.IO.StreamWriter = New System.IO.StreamWriter(CStr(Pfad2), False, System.Text.Encoding.Default)
 
         For i = 0 To ListView1.Items.Count - 1
-            eintrag = ""
             eintrag = worte(i + 1)
 
             For D = 1 To Len(eintrag) Step 2 'Buchstabenzähler
@@ -244,10 +233,7 @@ Public Class Form1
             Next D
 
             Prozent = CInt(50 + (i * 50 / ListView1.Items.Count))
-            D = Prozent Mod 1
-            If D = 0 Then
-                ProgressBar1.Value = Prozent
-            End If
+            ProgressBar1.Value = Prozent
         Next i
 
 
@@ -346,7 +332,7 @@ Public Class Form1
     ''' The backup holds one word per line with CR LF, the format that the import reads back.
     ''' </summary>
     Sub backup()
-        Dim i, Prozent, D As Object
+        Dim i, Prozent As Object
         Dim Pfad2 As Object
         Pfad2 = "\My Documents\backup.dic"
         mouse(11)
@@ -357,10 +343,7 @@ Public Class Form1
             word = ListView1.Items.Item(i).Text
             page = page & word & Chr(13) & Chr(10)
             Prozent = CInt((i * 100) / ListView1.Items.Count)
-            D = Prozent Mod 1
-            If D = 0 Then
-                ProgressBar1.Value = Prozent
-            End If
+            ProgressBar1.Value = Prozent
         Next i
         FN.Write(page)
         FN.Flush()
@@ -429,7 +412,7 @@ Public Class Form1
         End If
 
         ' Imports are limited to 8000 bytes.
-        If fileLen(CStr(datei)) > 8000 Then
+        If FileLen(datei) > 8000 Then
             If Sprache = 0 Then
                 MsgBox("Datei zu groß, bitte max 8 KB benutzen.", 64)
             End If
