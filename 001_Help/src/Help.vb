@@ -37,10 +37,10 @@ Module cerun402
         Dim pf
         pf = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
         ' Adds a trailing backslash only when missing, so file names can be appended directly.
-        If (Mid(pf, Len(pf)) = "\") <> 0 Then
+        If Mid(pf, Len(pf)) = "\" Then
             apath = pf
         Else
-            apath = (pf & "\")
+            apath = pf & "\"
         End If
     End Function
 
@@ -95,7 +95,7 @@ Module cerun402
     End Sub
 
     Sub Programminfo2()
-        MsgBox(app & Chr(13) & Chr(10) & "Version " & ver, 64, "Info")
+        MsgBox(app & vbCrLf & "Version " & ver, MsgBoxStyle.Information, "Info")
     End Sub
 
     Sub mailTorvirel()

@@ -86,7 +86,7 @@ Public Class Form1
         Dim Wort As String
         Dim item As System.Windows.Forms.ListViewItem
         ListView1.Items.Clear()
-        ListView1.Visible = 0
+        ListView1.Visible = False
         posAnfang = 0
 
 
@@ -121,7 +121,7 @@ Public Class Form1
 
         Next i
 
-        ListView1.Visible = 1
+        ListView1.Visible = True
         mouse(0)
 
     End Sub
@@ -265,28 +265,28 @@ Public Class Form1
         Dim msgb As Object
 
         ' ToolBarButton1.Enabled serves as the unsaved-changes flag. Edits set it and speichern
-        ' clears it. 36 is Yes/No with a question icon, and 7 is the No answer.
+        ' clears it.
         If ToolBarButton1.Enabled = True And VersionOS() < 2006 Then
             If Sprache = 0 Then
-                msgb = MsgBox("Wollen Sie die Änderungen speichern?", 36, "Speichern...")
+                msgb = MsgBox("Wollen Sie die Änderungen speichern?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Speichern...")
             End If
             If Sprache = 1 Then
-                msgb = MsgBox("Would you like save the changes?", 36, "Save...")
+                msgb = MsgBox("Would you like save the changes?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Save...")
             End If
             ' Answering No here leaves the whole handler, so the soft reset question is skipped as
             ' well.
-            If msgb = 7 Then Exit Sub
+            If msgb = MsgBoxResult.No Then Exit Sub
             speichern()
         End If
 
         If VersionOS() < 2006 Then
             If Sprache = 0 Then
-                msgb = MsgBox("Die Änderungen werden nach einem Softreset wirksam. Wollen Sie jetzt einen Softreset durchführen?", 36, "Softreset...")
+                msgb = MsgBox("Die Änderungen werden nach einem Softreset wirksam. Wollen Sie jetzt einen Softreset durchführen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Softreset...")
             End If
             If Sprache = 1 Then
-                msgb = MsgBox("The changes are active after softreset. Would you like perform a softreset now?", 36, "Softreset...")
+                msgb = MsgBox("The changes are active after softreset. Would you like perform a softreset now?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Softreset...")
             End If
-            If msgb = 7 Then Exit Sub
+            If msgb = MsgBoxResult.No Then Exit Sub
             SoftReset()
         End If
     End Sub
@@ -304,22 +304,22 @@ Public Class Form1
     Private Sub MenuItem5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
         Dim msgb As Object
         If Sprache = 0 Then
-            msgb = MsgBox("Wollen Sie jetzt einen Softrese durchführen?", 36, "Softreset...")
+            msgb = MsgBox("Wollen Sie jetzt einen Softrese durchführen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Softreset...")
         End If
         If Sprache = 1 Then
-            msgb = MsgBox("Would you like perform a softreset now?", 36, "Softreset...")
+            msgb = MsgBox("Would you like perform a softreset now?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Softreset...")
         End If
-        If msgb = 7 Then Exit Sub
+        If msgb = MsgBoxResult.No Then Exit Sub
 
         If ToolBarButton1.Enabled = True Then
             If Sprache = 0 Then
-                msgb = MsgBox("Wollen Sie die Änderungen speichern?", 36, "Speichern...")
+                msgb = MsgBox("Wollen Sie die Änderungen speichern?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Speichern...")
             End If
             If Sprache = 1 Then
-                msgb = MsgBox("Would you like save changes?", 36, "Save...")
+                msgb = MsgBox("Would you like save changes?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Save...")
             End If
             ' The soft reset below runs whether or not the user chose to save.
-            If msgb <> 7 Then speichern()
+            If msgb <> MsgBoxResult.No Then speichern()
         End If
 
         SoftReset()
@@ -341,7 +341,7 @@ Public Class Form1
         Dim word, page As Object
         For i = 0 To ListView1.Items.Count - 1
             word = ListView1.Items.Item(i).Text
-            page = page & word & Chr(13) & Chr(10)
+            page = page & word & vbCrLf
             Prozent = CInt((i * 100) / ListView1.Items.Count)
             ProgressBar1.Value = Prozent
         Next i
@@ -378,20 +378,20 @@ Public Class Form1
         inhalt = sr.ReadToEnd()
         sr.Close()
 
-        MsgBoxB(inhalt, 32, titel)
+        MsgBoxB(inhalt, MsgBoxStyle.Question, titel)
 
     End Sub
     Private Sub MenuItem11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
         Programminfo2()
     End Sub
     Private Sub MenuItem14_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem14.Click
-        Dim msgb As Object = 7
+        Dim msgb As Object = MsgBoxResult.No
         If Sprache = 0 Then 'deutsch
-            msgb = MsgBox("Wollen Sie wirklich die gesamte Liste löschen?", 36, "Löschen...")
+            msgb = MsgBox("Wollen Sie wirklich die gesamte Liste löschen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Löschen...")
         Else 'english
-            msgb = MsgBox("Would you like delete the complete list?", 36, "Delete all..")
+            msgb = MsgBox("Would you like delete the complete list?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete all..")
         End If
-        If msgb = 7 Then Exit Sub
+        If msgb = MsgBoxResult.No Then Exit Sub
 
         ' The backup is written before clearing, so the full list survives in backup.dic even
         ' though speichern then writes an empty dictionary.
@@ -414,10 +414,10 @@ Public Class Form1
         ' Imports are limited to 8000 bytes.
         If FileLen(datei) > 8000 Then
             If Sprache = 0 Then
-                MsgBox("Datei zu groß, bitte max 8 KB benutzen.", 64)
+                MsgBox("Datei zu groß, bitte max 8 KB benutzen.", MsgBoxStyle.Information)
             End If
             If Sprache = 1 Then
-                MsgBox("File to big, please use max. 8 KB.", 64)
+                MsgBox("File to big, please use max. 8 KB.", MsgBoxStyle.Information)
             End If
             Exit Sub
         End If
