@@ -70,7 +70,7 @@ Module keyboard
     ''' shift state and is dropped, e.g. &amp;H0141 gives &amp;H41.
     ''' </summary>
     Public Function GetKeyCodeFromAscii(ByVal KeyAscii As Long, ByVal ShiftState As Long)
-        Dim virtKey, shiftKey As Integer
+        Dim virtKey As Integer
         virtKey = VkKeyScan(KeyAscii)
         GetKeyCodeFromAscii = virtKey And 255
     End Function
@@ -87,11 +87,11 @@ Module keyboard
         'loop through each character and send appropriate keystroke
         Dim intLoop, intKey As Integer
         Dim enumVirtKey As eVirtualKeyCode
-        Dim bCapsLock As Boolean
+        Dim bShift As Boolean
         For intLoop = 1 To Len(sText)
             strChar = Mid(sText, intLoop, 1)
             ' Reset for every character so Shift is only wrapped around the character that set it.
-            bCapsLock = False
+            bShift = False
             If strChar = "{" Then
                 ' Each match moves intLoop by the name's length plus one so it sits on the closing
                 ' brace and Next steps past it: "{ENTER}" at position 1 leaves intLoop at 7. Near
@@ -253,9 +253,9 @@ Module keyboard
                 ' "A" gives &H141 and "." &HBE.
                 intKey = VkKeyScan(Asc(strChar))
                 'Detect whether to send virtual shift
-                bCapsLock = (intKey And &H100) <> 0
+                bShift = (intKey And &H100) <> 0
                 'send virtual shift
-                If bCapsLock Then
+                If bShift Then
                     'send a virtual shift (&H10)
                     keybd_event(eVirtualKeyCode.VK_SHIFT, 0, 0, 0)
                 End If
@@ -269,8 +269,8 @@ Module keyboard
             keybd_event(enumVirtKey, 0, 0, 0)
             keybd_event(enumVirtKey, 0, KEYEVENTF_KEYUP, 0)
 
-            'if capslock on send virtual shift keyup to release shift
-            If bCapsLock Then
+            'if shift was sent, send virtual shift keyup to release it
+            If bShift Then
                 ' Shift is released only after the key's own up event, so the key is still seen as
                 ' shifted.
                 keybd_event(eVirtualKeyCode.VK_SHIFT, 0, KEYEVENTF_KEYUP, 0)
