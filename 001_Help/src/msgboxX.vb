@@ -40,12 +40,12 @@ Public Class msgboxX
         On Error Resume Next
         Pfad = apath()
         Dim s1 As System.IO.StreamReader
-        Dim anstext As String
-        If Sprache = 0 Then anstext = Pfad & "hilfe.txt"
-        If Sprache = 1 Then anstext = Pfad & "help.txt"
+        Dim Dat As String
+        If Sprache = 0 Then Dat = Pfad & "hilfe.txt"
+        If Sprache = 1 Then Dat = Pfad & "help.txt"
 
         ' Help files must be UTF-16 little-endian.
-        s1 = New System.IO.StreamReader(anstext, System.Text.Encoding.Unicode)
+        s1 = New System.IO.StreamReader(Dat, System.Text.Encoding.Unicode)
         TextBox1.Text = s1.ReadToEnd
         s1.Close()
     End Sub
