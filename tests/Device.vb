@@ -14,8 +14,18 @@ Module Device
         Loop While watch.ElapsedMilliseconds < ms
     End Sub
 
-    ''' <summary>Puts the mouse pointer on the control, so that the display's keys go to its window.</summary>
+    ''' <summary>
+    ''' Puts the mouse pointer on the control, so that the display's keys go to its window. Mono 6.8
+    ''' reads the pointer that XSetLocaleModifiers returns as a one-byte Boolean, so about one start in
+    ''' 16 opens no input method and drops typed umlauts; its setup is repeated until one is open.
+    ''' </summary>
     Sub PointAt(ByVal target As Control)
+        Const Hidden = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static
+        Dim keyboard = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", Hidden).GetValue(Nothing)
+        For tries = 1 To 20
+            If CType(keyboard.GetType().GetField("xim", Hidden).GetValue(keyboard), IntPtr) <> IntPtr.Zero Then Exit For
+            keyboard.GetType().GetMethod("SetupXIM", Hidden).Invoke(keyboard, Nothing)
+        Next
         Cursor.Position = target.PointToScreen(New Drawing.Point(2, 2))
         Pump(Function() False, 200)
     End Sub
